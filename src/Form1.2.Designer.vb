@@ -1,0 +1,56 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents FONT_OUT As System.Windows.Forms.Button
+    Friend WithEvents PIC_OUT As System.Windows.Forms.Button
+    Friend WithEvents TRANSFER As System.Windows.Forms.Button
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents SeriellPortToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CONNECT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TaskToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TransferDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents ERASEBUTTON As System.Windows.Forms.Button
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents SUBSECTOR2 As System.Windows.Forms.ComboBox
+    Friend WithEvents SUBSECTOR1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents SECTOR As System.Windows.Forms.ComboBox
+    Friend WithEvents ERASE3 As System.Windows.Forms.RadioButton
+    Friend WithEvents ERASE2 As System.Windows.Forms.RadioButton
+    Friend WithEvents ERASE1 As System.Windows.Forms.RadioButton
+    Friend WithEvents FONTLIST As System.Windows.Forms.ListBox
+    Friend WithEvents PICTURELIST As System.Windows.Forms.ListBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents FLASH_SIZE As System.Windows.Forms.ComboBox
+    Friend WithEvents ERASEADRESSE As System.Windows.Forms.Label
+    Friend WithEvents FONTLISTUP As System.Windows.Forms.Button
+    Friend WithEvents FONTLISTDOWN As System.Windows.Forms.Button
+    Friend WithEvents PICTURELISTDOWN As System.Windows.Forms.Button
+    Friend WithEvents PICTURELISTUP As System.Windows.Forms.Button
+    Friend WithEvents ReadDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents CLEARTABLE As System.Windows.Forms.Button
+    Friend WithEvents READDATA As System.Windows.Forms.Button
+    Friend WithEvents READEND As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents READSTART As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents READNUMBERS As System.Windows.Forms.ComboBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents ColorDepthToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
