@@ -157,7 +157,7 @@ Partial Public Class Form1
         Form3.Enabled = False
         ' Strings and chars written to the port are converted through the system's default ANSI
         ' code page.
-        SerialPort1.Encoding = System.Text.Encoding.Default
+        SerialPort1.Encoding = System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage)
 
         ' The ini path is taken from the current working directory, so a different start directory
         ' means different or no saved settings.
