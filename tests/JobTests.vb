@@ -207,7 +207,6 @@ Public Class JobTests
     Public Sub ExitAndClosing_SendTheStopCodeAndSaveTheIni()
         Connect()
         Choose(Form.RGB565forDisplay320x240ToolStripMenuItem)
-        Form.Baud_Dropbox.SelectedIndex = 0
         Form.Close()
         Assert.IsFalse(Form.SerialPort1.IsOpen)
         Assert.AreEqual(Ini(PortIndex, "565", "115200"), File.ReadAllText("DataTransfer_Wizard.ini"))

@@ -52,6 +52,7 @@ Public MustInherit Class Wizard
     Protected Sub Connect()
         If Form Is Nothing Then Open()
         Form.COMPORT.SelectedItem = Port
+        Form.Baud_Dropbox.SelectedIndex = 0
         Form.CONNECT.PerformClick()
         Assert.AreEqual(Port & " connected", Form.ToolStripStatusLabel1.Text, String.Join(" | ", Messages))
     End Sub
