@@ -529,11 +529,10 @@ Partial Public Class Form1
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         edit_init_file(COMPORT.SelectedIndex)
-        If Not SerialPort1.IsOpen Then
-            ' Start code 0 is sent here only when the port was closed; the port is opened just for
-            ' it.
-            SerialPort1.Open() : send_startcode(0) : send_dummy_byte() : SerialPort1.Close()
-        End If
+        ' Start code 0 goes out on the port, opened for it where it was closed; the port is closed
+        ' before Reset_Device.
+        If Not SerialPort1.IsOpen Then SerialPort1.Open()
+        send_startcode(0) : send_dummy_byte() : SerialPort1.Close()
         Reset_Device()
         Close()
     End Sub

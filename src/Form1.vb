@@ -39,9 +39,9 @@ Partial Public Class Form1
     Dim flash_size_occupied As ULong    'in bytes
     Dim flash_transf_addr_start, flash_transf_addr_end As ULong
 
-    Dim Serial_Daten_Buf_Size As Byte = 31
+    Dim Serial_Daten_Buf_Size As Byte = 9
     ''' <summary>
-    ''' Bound 30 gives 31 chars, matching Serial_Daten_Buf_Size.
+    ''' Bound 30 gives 31 chars, room for the largest Serial_Daten_Buf_Size (18, at 230400 baud).
     ''' </summary>
     Dim Serial_Daten_Buf(30) As Char
     Dim Serial_Daten_Buf_index As Byte

@@ -2,12 +2,14 @@
 # Stand-in setup (not part of the program): puts the board's stand-in (stubs/device) on a
 # virtual serial line, $DEVICE_PORT (/dev/ttyUSB0) <-> socat <-> $DEVICE_DIR/device, runs the
 # given command with the pty fix (stubs/ptyfix.c) preloaded, then stops the stand-in and the line.
-# The stand-in's log is $DEVICE_DIR/device.log.
+# The stand-in's log is $DEVICE_DIR/device.log. FONTCONFIG_FILE gives the program the fonts of
+# stubs/fonts.conf.
 set -u
 root=$(cd "$(dirname "$0")/.." && pwd)
 export DEVICE_DIR=${DEVICE_DIR:-/tmp/datatransfer-device}
 export DEVICE_PORT=${DEVICE_PORT:-/dev/ttyUSB0}
 export DEVICE_LOG=$DEVICE_DIR/device.log
+export FONTCONFIG_FILE=$root/stubs/fonts.conf
 mkdir -p "$DEVICE_DIR"
 cc -shared -fPIC -o "$root/stubs/ptyfix.so" "$root/stubs/ptyfix.c" -ldl || exit 1
 socat pty,raw,echo=0,link="$DEVICE_PORT" pty,raw,echo=0,link="$DEVICE_DIR/device" &

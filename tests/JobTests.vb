@@ -212,11 +212,12 @@ Public Class JobTests
         Assert.AreEqual(Ini(PortIndex, "565", "115200"), File.ReadAllText("DataTransfer_Wizard.ini"))
 
         Open()
+        Connect()
         Choose(Form.RGB888forDisplay480x272ToolStripMenuItem)
         Form.ExitToolStripMenuItem.PerformClick()
         Assert.IsTrue(Form.IsDisposed)
         Assert.AreEqual(Ini(PortIndex, "888", "115200"), File.ReadAllText("DataTransfer_Wizard.ini"))
-        CollectionAssert.AreEqual({"CONNECT", "STOP", "STOP"}, DeviceLog())
+        CollectionAssert.AreEqual({"CONNECT", "STOP", "CONNECT", "STOP"}, DeviceLog())
     End Sub
 
     <Test>

@@ -19,6 +19,20 @@ Public Class RuleTests
     End Sub
 
     <Test>
+    Public Sub Turbo888_AtAFirstStartWithNoBaudChosenSendsTheWholePicture()
+        Open()
+        Form.COMPORT.SelectedItem = Port
+        Form.CONNECT.PerformClick()
+        Drop(Form.PICTURELIST, Picture("first.bmp", 40, 30, 5))
+        Form.TRANSFER.PerformClick()
+        CloseReport()
+        StringAssert.Contains("first.bmp" & vbTab & "0x100 ~ 0xF0F", File.ReadAllText("Data_Transfer_report.txt"))
+        Assert.IsTrue(DeviceLog()(1).StartsWith("WRITE 1 0x100 ~ 0xF0F 3600 bytes: 23 05 05 24 05 2D"))
+        CollectionAssert.AreEqual({"0x000F0D	0x67	0x37	0x1D"}, ReadFlash("000F0D", 3))
+        CollectionAssert.IsEmpty(Messages)
+    End Sub
+
+    <Test>
     Public Sub Rgb565_PacksEachPixelLowByteFirst()
         Connect()
         Choose(Form.Speed_Dropbox)
