@@ -309,6 +309,7 @@ ErrComPort:
         Else
             get_image_size = 0
         End If
+        img.Dispose()
     End Function
 
     Function get_font_size(ByVal font_path As String) As Long
@@ -469,6 +470,7 @@ ErrComPort:
             ' The logged end address is inclusive, matching the end sent in the start code.
             report_content = PICTURELIST.Items(j) & vbTab & "0x" & Hex(flash_transf_addr_start) & " ~ " & "0x" & Hex(flash_transf_addr_end) & vbTab & "img.Height: " & img.Height & vbTab & "img.Width: " & img.Width & vbNewLine
             My.Computer.FileSystem.WriteAllText(System.IO.Directory.GetCurrentDirectory & "\Data_Transfer_report.txt", report_content, True)
+            img.Dispose()
 
             ' A missing answer stops the remaining pictures and returns False, which skips the
             ' font transfer in TRANSFER_Click.

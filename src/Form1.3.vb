@@ -263,9 +263,10 @@ Partial Public Class Form1
             get_answer()
             Label4.Text = ""
             SerialPort1.ReadTimeout = 3000
-            erase1_activate()
-            erase2_activate()
-            erase3_activate()
+            ' Only the group of the checked mode is enabled again.
+            If erase_mode = 1 Then erase1_activate()
+            If erase_mode = 2 Then erase2_activate()
+            If erase_mode = 3 Then erase3_activate()
             ERASEBUTTON.Enabled = True
         End If
 
@@ -340,7 +341,8 @@ Partial Public Class Form1
     End Sub
     Private Sub update_read_endadresse()
         ' SelectedIndex n means n + 1 bytes, so the end is start + n. For example, 0x000100 with
-        ' index 15 gives 0x00010F.
+        ' index 15 gives 0x00010F. An empty start address leaves the end as it is.
+        If READSTART.Text = "" Then Exit Sub
         Dim temp As String = Hex(Int("&H" + READSTART.Text) + READNUMBERS.SelectedIndex)
         READEND.Text = StrDup((6 - Len(temp)), "0") + temp
     End Sub
@@ -423,7 +425,7 @@ Partial Public Class Form1
     End Function
 
     Private Sub READDATA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles READDATA.Click
-        If Not SerialPort1.IsOpen Then Exit Sub
+        If Not SerialPort1.IsOpen Or READSTART.Text = "" Then Exit Sub
         READDATA.Enabled = False
         CLEARTABLE.Enabled = False
         READNUMBERS.Enabled = False
@@ -457,7 +459,8 @@ Partial Public Class Form1
 
         ' Eight bytes per line, each line labelled with its own address. For example, 20 bytes
         ' from 0x000100 give lines at 0x000100, 0x000108 and 0x000110, the last with 4 bytes.
-        For i = 1 To READNUMBERS.SelectedIndex + 1 ' maximal 8 Words on one line on the table
+        ' Only the bytes that arrived are listed.
+        For i = 1 To pointer ' maximal 8 Words on one line on the table
             entry_line += vbTab + "0x" + StrDup((2 - Len(Hex(read_array(i - 1)))), "0") + Hex(read_array(i - 1))
             If (i Mod 8 = 0) And i <> 0 Then
                 ListBox1.Items.Add(start_adresse_add_array + entry_line)

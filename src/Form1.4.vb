@@ -120,7 +120,7 @@ label:
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         OpenFileDialog_bslFile.Title = "Open Code"
-        OpenFileDialog_bslFile.InitialDirectory = 17
+        OpenFileDialog_bslFile.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyComputer)
         OpenFileDialog_bslFile.Filter = "Hex File (*.hex)|*.hex"
         OpenFileDialog_bslFile.RestoreDirectory = True
         OpenFileDialog_bslFile.FileName = ""
@@ -247,13 +247,13 @@ erasing_loop:
             ' Polls with DoEvents so Timer2 keeps ticking during a long erase. Only the first
             ' character of each read is checked: 0x79 means success and 0x1F means failure.
             recv = SerialPort1.ReadExisting()
-            If recv = "" Then
+            If recv = "" And timer_counter < 50 Then
                 Application.DoEvents()
                 GoTo erasing_loop
-            ElseIf Asc(recv) = &H79 Then
+            ElseIf recv <> "" AndAlso Asc(recv) = &H79 Then
                 Erase_Device = True
                 ListBox2.Items.Add("All Memory erased.")
-            ElseIf Asc(recv) = &H1F Or timer_counter = 50 Then
+            ElseIf recv = "" OrElse Asc(recv) = &H1F Or timer_counter = 50 Then
                 If SerialPort1.IsOpen = True Then
                     SerialPort1.Close()
                 End If
@@ -271,7 +271,12 @@ erasing_loop:
 
     Private Function open_RS232() As Boolean
         SerialPort1.PortName = COMPORT.Text
-        SerialPort1.Open()
+        ' A port in use or unplugged stays closed and takes the "can not be opened" branch.
+        Try
+            SerialPort1.Open()
+        Catch ex As IOException
+        Catch ex As UnauthorizedAccessException
+        End Try
         System.Threading.Thread.Sleep(50)
         If SerialPort1.IsOpen Then
             ListBox2.Items.Add(COMPORT.Text & " is opened!")
@@ -354,29 +359,31 @@ erasing_loop:
                     Adr_4 = Convert.ToInt16(Mid(line, 6, 2), 16)
                 End If
                 recd_type = Convert.ToInt16(Mid(line, 8, 2), 16)
-                If recd_type = 4 Then
-                    Adr_1 = Convert.ToInt16(Mid(line, 10, 2), 16)
-                    Adr_2 = Convert.ToInt16(Mid(line, 12, 2), 16)
-                End If
                 If recd_type = 0 Then
                     For i = 0 To Lenth Step 1
                         Data(Data_index) = Convert.ToInt16(Mid(line, 10 + i * 2, 2), 16)
                         Data_index += 1
                     Next
                 End If
-                ' A block goes out when exactly 256 bytes are collected, when a type 4 record
-                ' arrives with data pending, or on a type 5 record. The test is for exactly 256,
+                ' A block goes out when exactly 256 bytes are collected, or when a type 4, type 5
+                ' or end-of-file record arrives with data pending. The test is for exactly 256,
                 ' so record lengths must add up to 256 to close a full block here.
-                If Data_index = 256 Or (recd_type = 4 And Data_index <> 0) Or recd_type = 5 Then
+                If Data_index = 256 Or ((recd_type = 4 Or recd_type = 5 Or recd_type = 1) And Data_index <> 0) Then
                     If Progr_Device() = False Then
                         If SerialPort1.IsOpen Then
                             SerialPort1.Close()
                         End If
                         Progr_BT.Enabled = True
                         activate_all()
+                        reader.Close()
                         Exit Sub
                     End If
                     Data_index = 0
+                End If
+                ' The upper address is taken after the pending block went out at the old one.
+                If recd_type = 4 Then
+                    Adr_1 = Convert.ToInt16(Mid(line, 10, 2), 16)
+                    Adr_2 = Convert.ToInt16(Mid(line, 12, 2), 16)
                 End If
             Loop
             ' The loop only leaves early on a line without ':', so unread lines mean part of the
@@ -538,7 +545,11 @@ erasing_loop:
         SerialPort1.PortName = COMPORT.Text
         If SerialPort1.IsOpen Then
         Else
-            SerialPort1.Open()
+            Try
+                SerialPort1.Open()
+            Catch ex As IOException
+            Catch ex As UnauthorizedAccessException
+            End Try
         End If
         If SerialPort1.IsOpen Then
             ListBox2.Items.Add(COMPORT.Text & " is opened!")
@@ -645,6 +656,8 @@ erasing_loop:
                     ' up to the first tab.
                     If (InStr(1, line, ":\") > 0 Or InStr(1, line, "\\") > 0) Then
                         lenth_sum = InStr(1, line, vbTab)
+                        ' A line with no tab is a name alone.
+                        If lenth_sum = 0 Then lenth_sum = Len(line) + 1
                         lenth_sum1 = InStr(1, line, vbTab & "img.Height: ")
                         lenth_sum2 = InStr(1, line, vbTab & "Fonts ")
                         ' Only a repeat of the immediately preceding name is skipped; a name seen
@@ -692,7 +705,7 @@ erasing_loop:
     Private Sub ExportMenuItem1_Click(sender As Object, e As EventArgs) Handles ExportMenuItem1.Click
         ExportFile.Filter = "TXT Files|*.TXT;*.txt"
         ExportFile.Title = "Save a Report File"
-        ExportFile.ShowDialog()
+        If ExportFile.ShowDialog() <> DialogResult.OK Then Exit Sub
         If ExportFile.FileName <> "" Then
             ' The source is taken from the current working directory, not the program folder.
             My.Computer.FileSystem.CopyFile(System.IO.Directory.GetCurrentDirectory() & "\Data_Transfer_report.txt", ExportFile.FileName, Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)

@@ -73,7 +73,7 @@ Partial Public Class Form1
                 flash_transf_addr_end = image.Height * image.Width * 2 - 1 + flash_transf_addr_start
 
                 send_startcode(1)
-                If Speed_Dropbox.Checked = False Then delay(80000)  'transfer rate dependent; must be optimized somehow.
+                If Speed_Dropbox.Checked Then delay(80000)  'transfer rate dependent; must be optimized somehow.
                 Dim row, col As Long
                 For row = 0 To image.Height - 1
                     For col = 0 To image.Width - 1
@@ -102,6 +102,7 @@ Partial Public Class Form1
             ' The report is appended to, not overwritten, and sits in the current working
             ' directory.
             My.Computer.FileSystem.WriteAllText(Directory.GetCurrentDirectory + "\Data_Transfer_report.txt", Data_in_Text, True)
+            image.Dispose()
 
             ' Stopping skips all later items; the blank separator line below is still appended.
             If get_answer() = False Then ' user not want to send the next file.

@@ -8,7 +8,7 @@ Imports System.Text
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function GetTickCount Lib "kernel32" Alias "GetTickCount" () As Long
+    Private Declare Function GetTickCount Lib "kernel32" Alias "GetTickCount" () As Integer
 
     ''' <summary>
     ''' Data(255) holds 256 bytes, indices 0 to 255.
@@ -163,7 +163,8 @@ Partial Public Class Form1
         ' means different or no saved settings.
         If IO.File.Exists(System.Environment.CurrentDirectory & "\" & "DataTransfer_Wizard.ini") Then
             Dim myStreamReader As New IO.StreamReader(System.Environment.CurrentDirectory & "\" & "DataTransfer_Wizard.ini")
-            While myStreamReader.Peek >= 0
+            ' A file that cannot be opened leaves the reader Nothing, and nothing is read.
+            While myStreamReader IsNot Nothing AndAlso myStreamReader.Peek >= 0
                 Dim str_temp As String = myStreamReader.ReadLine
                 ' Only lines of the form "(d)" with a single digit set current_com. "(888)" and
                 ' "(565)" have ")" at a later position, so they never match. An index written as

@@ -19,6 +19,12 @@ Public Class JobTests
         Assert.AreEqual({64, 64, 16, 256}, {Form.SECTOR.Items.Count, Form.SUBSECTOR1.Items.Count, Form.SUBSECTOR2.Items.Count, Form.READNUMBERS.Items.Count})
         Assert.AreEqual({"3F", "F", "1"}, {Form.SECTOR.Items(63), Form.SUBSECTOR2.Items(15), CStr(Form.READNUMBERS.SelectedItem)})
         Assert.IsFalse(Form.TRANSFER.Enabled)
+
+        Form.Close()
+        Using locked As New FileStream("DataTransfer_Wizard.ini", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Open()
+            Assert.AreEqual(256, Form.READNUMBERS.Items.Count)
+        End Using
     End Sub
 
     <Test>
@@ -131,6 +137,7 @@ Public Class JobTests
             Form.SUBSECTOR1.SelectedItem = "00"
             Form.SUBSECTOR2.SelectedItem = "0"
             Form.ERASEBUTTON.PerformClick()
+            Assert.AreEqual({mode Is Form.ERASE2, mode Is Form.ERASE3}, {Form.SECTOR.Enabled, Form.SUBSECTOR1.Enabled}, mode.Text)
             Assert.AreEqual("0x000100" & String.Concat(Enumerable.Repeat(vbTab & "0xFF", 8)), ReadFlash("000100", 8)(0), mode.Text)
         Next
         Dim log As String() = DeviceLog()
@@ -153,6 +160,9 @@ Public Class JobTests
             validate.Invoke(Form.READSTART, {New ComponentModel.CancelEventArgs()})
             Assert.AreEqual("", Form.READSTART.Text)
         Next
+        Form.READNUMBERS.SelectedIndex = 3
+        Form.READDATA.PerformClick()
+        Assert.IsTrue(Form.READDATA.Enabled)
         CollectionAssert.AreEqual({"False Start Address !" & vbCrLf & "Try again.", "False Start Address !" & vbCrLf & "Try again."}, Messages)
     End Sub
 
@@ -170,6 +180,30 @@ Public Class JobTests
         Form.Progr_BT.PerformClick()
         CollectionAssert.Contains(Form.ListBox2.Items, "Successful downloaded.")
         CollectionAssert.AreEqual({"BOOT sync", "BOOT erase", "BOOT write 0x8000000 16 bytes: 00 01 02 03 04 05 06 07 08 09 0A 0B 0C 0D 0E 0F"}, DeviceLog())
+
+        ' 272 bytes, a new upper address, 4 bytes, and the end with no type 5 record; then 256
+        ' bytes followed by a type 5 record.
+        Dim records As String = ":020000040800F2" & vbCrLf
+        For address As Integer = 0 To &H100 Step 16
+            records &= ":10" & address.ToString("X4") & "00" & String.Concat(Enumerable.Repeat("11", 16)) & "00" & vbCrLf
+        Next
+        File.WriteAllText(Form.TextBox2.Text, records & ":020000040801F1" & vbCrLf & ":04000000AABBCCDD00" & vbCrLf & ":00000001FF" & vbCrLf)
+        Form.ListBox2.Items.Clear()
+        Form.Progr_BT.PerformClick()
+        CollectionAssert.Contains(Form.ListBox2.Items, "Successful downloaded.")
+        CollectionAssert.IsSubsetOf({"BOOT write 0x8000000 256 bytes: 11 11 11 11 11 11 11 11 11 11 11 11 11 11 11 11",
+                                     "BOOT write 0x8000100 16 bytes: 11 11 11 11 11 11 11 11 11 11 11 11 11 11 11 11",
+                                     "BOOT write 0x8010000 4 bytes: AA BB CC DD"}, DeviceLog())
+        File.WriteAllText(Form.TextBox2.Text, records.Substring(0, records.LastIndexOf(":10")) & ":0400000508000000EF" & vbCrLf & ":00000001FF" & vbCrLf)
+        Form.ListBox2.Items.Clear()
+        Form.Progr_BT.PerformClick()
+        CollectionAssert.Contains(Form.ListBox2.Items, "Successful downloaded.")
+
+        Form.COMPORT.Items.Add("/dev/ttyUSB9")
+        Form.COMPORT.SelectedItem = "/dev/ttyUSB9"
+        Form.Progr_BT.PerformClick()
+        CollectionAssert.Contains(Form.ListBox2.Items, "/dev/ttyUSB9 can not be opened!")
+        Assert.IsTrue(Form.Progr_BT.Enabled)
     End Sub
 
     <Test>
