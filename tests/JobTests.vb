@@ -204,6 +204,8 @@ Public Class JobTests
         Form.Progr_BT.PerformClick()
         CollectionAssert.Contains(Form.ListBox2.Items, "/dev/ttyUSB9 can not be opened!")
         Assert.IsTrue(Form.Progr_BT.Enabled)
+        Form.ExitToolStripMenuItem.PerformClick()
+        Assert.IsTrue(Form.IsDisposed)
     End Sub
 
     <Test>
