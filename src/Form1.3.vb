@@ -534,13 +534,7 @@ Partial Public Class Form1
         edit_init_file(COMPORT.SelectedIndex)
         ' Start code 0 goes out on the port, opened for it where it was closed; the port is closed
         ' before Reset_Device. A port in use or unplugged gets no start code.
-        If Not SerialPort1.IsOpen Then
-            Try
-                SerialPort1.Open()
-            Catch ex As IOException
-            Catch ex As UnauthorizedAccessException
-            End Try
-        End If
+        If Not SerialPort1.IsOpen Then open_port()
         If SerialPort1.IsOpen Then send_startcode(0) : send_dummy_byte() : SerialPort1.Close()
         Reset_Device()
         Close()

@@ -269,14 +269,20 @@ erasing_loop:
         ListBox2.SelectedIndex = ListBox2.Items.Count - 1
     End Function
 
-    Private Function open_RS232() As Boolean
-        SerialPort1.PortName = COMPORT.Text
-        ' A port in use or unplugged stays closed and takes the "can not be opened" branch.
+    ''' <summary>
+    ''' A port in use or unplugged stays closed; callers look at IsOpen.
+    ''' </summary>
+    Private Sub open_port()
         Try
             SerialPort1.Open()
         Catch ex As IOException
         Catch ex As UnauthorizedAccessException
         End Try
+    End Sub
+
+    Private Function open_RS232() As Boolean
+        SerialPort1.PortName = COMPORT.Text
+        open_port()
         System.Threading.Thread.Sleep(50)
         If SerialPort1.IsOpen Then
             ListBox2.Items.Add(COMPORT.Text & " is opened!")
@@ -545,11 +551,7 @@ erasing_loop:
         SerialPort1.PortName = COMPORT.Text
         If SerialPort1.IsOpen Then
         Else
-            Try
-                SerialPort1.Open()
-            Catch ex As IOException
-            Catch ex As UnauthorizedAccessException
-            End Try
+            open_port()
         End If
         If SerialPort1.IsOpen Then
             ListBox2.Items.Add(COMPORT.Text & " is opened!")
