@@ -68,7 +68,7 @@ Partial Public Class Form1
                 ' convert with CULng and fit in a Byte.
                 closing_bracket_pos = InStrRev(font_char_break(i), "{")
                 next_comma_pos = InStrRev(font_char_break(i), ",")
-                byte_to_write = Int(CULng(Mid(font_char_break(i), closing_bracket_pos + 1, next_comma_pos - closing_bracket_pos - 1))) 'first BYTE
+                byte_to_write = CULng(Mid(font_char_break(i), closing_bracket_pos + 1, next_comma_pos - closing_bracket_pos - 1)) 'first BYTE
                 SerialPort1.Write(Chr(byte_to_write))
                 ' Skips the comma and the one character after it.
                 char_breaked = Mid(font_char_break(i), next_comma_pos + 2)
@@ -81,7 +81,7 @@ Partial Public Class Form1
 
                 paint_form2(True, PICTURELIST.Items.Count + l + 1, PICTURELIST.Items.Count + FONTLIST.Items.Count, UBound(font_line_break) + i, UBound(font_line_break) + UBound(font_char_break))
             Next
-            report_line = FONTLIST.Items(l).ToString + vbTab + vbTab + "Fonts Index starts:" + vbTab + "0x" + Hex(flash_transf_addr_start) + " ~ " + "0x" + Hex(vbTab & flash_transf_addr_end) + vbNewLine
+            report_line = FONTLIST.Items(l).ToString + vbTab + vbTab + "Fonts Index starts:" + vbTab + "0x" + Hex(flash_transf_addr_start) + " ~ " + "0x" + Hex(flash_transf_addr_end) + vbNewLine
             My.Computer.FileSystem.WriteAllText(Directory.GetCurrentDirectory() + "\" + "Data_Transfer_report.txt", report_line, True)
             If get_answer() = False Then
                 send_fonts = False
@@ -127,12 +127,12 @@ Partial Public Class Form1
             ' bytes.
             SerialPort1.Write(Chr(Fix(flash_fonts_info(i, 0) / 65536)))
             SerialPort1.Write(Chr(Fix((flash_fonts_info(i, 0) Mod 65536) / 256)))
-            SerialPort1.Write(Chr(Fix((flash_fonts_info(i, 0) Mod 256))))
+            SerialPort1.Write(Chr(flash_fonts_info(i, 0) Mod 256))
             SerialPort1.Write(Chr(Fix(flash_fonts_info(i, 1) / 65536)))
             SerialPort1.Write(Chr(Fix((flash_fonts_info(i, 1) Mod 65536) / 256)))
-            SerialPort1.Write(Chr(Fix((flash_fonts_info(i, 1) Mod 256))))
-            SerialPort1.Write(Chr(Fix(flash_fonts_info(i, 2))))
-            SerialPort1.Write(Chr(Fix(flash_fonts_info(i, 3))))
+            SerialPort1.Write(Chr(flash_fonts_info(i, 1) Mod 256))
+            SerialPort1.Write(Chr(flash_fonts_info(i, 2)))
+            SerialPort1.Write(Chr(flash_fonts_info(i, 3)))
         Next
         get_answer()
     End Sub
@@ -146,7 +146,7 @@ Partial Public Class Form1
         Try
             ' Lets the form repaint before the blocking read.
             System.Windows.Forms.Application.DoEvents()
-            Asc(SerialPort1.ReadByte)
+            SerialPort1.ReadByte()
         Catch ex As TimeoutException
             MsgBox("Communication Error !")
             get_answer = False
@@ -347,7 +347,7 @@ Partial Public Class Form1
         READEND.Text = StrDup((6 - Len(temp)), "0") + temp
     End Sub
     Private Sub READSTART_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles READSTART.KeyDown
-        If e.KeyCode = 13 Then '13 = "Enter"
+        If e.KeyCode = Keys.Enter Then
             If IsCorrect(3, READSTART.Text) Then
                 READSTART.Text = correct_format(READSTART.Text)
                 update_read_endadresse()

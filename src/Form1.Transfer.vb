@@ -74,7 +74,7 @@ ErrComPort:
         ' Every command is a frame that starts with byte 104 and the command byte. The listed
         ' commands then add six payload bytes, so each of those frames is eight bytes long.
         ' Commands outside the Select send only the two leading bytes.
-        SerialPort1.Write(Chr(Int(104)))
+        SerialPort1.Write(Chr(104))
         ' When Speed_Dropbox is checked, all inter-byte pauses are skipped.
         If Speed_Dropbox.Checked = False Then delay(80000)
 
@@ -90,13 +90,13 @@ ErrComPort:
                 If Speed_Dropbox.Checked = False Then delay(80000)
                 SerialPort1.Write(Chr(Int((flash_transf_addr_start Mod 65536) / 256)))
                 If Speed_Dropbox.Checked = False Then delay(80000)
-                SerialPort1.Write(Chr(Int(flash_transf_addr_start Mod 256)))
+                SerialPort1.Write(Chr(flash_transf_addr_start Mod 256))
                 If Speed_Dropbox.Checked = False Then delay(80000)
                 SerialPort1.Write(Chr(Int(flash_transf_addr_end / 65536)))
                 If Speed_Dropbox.Checked = False Then delay(80000)
                 SerialPort1.Write(Chr(Int((flash_transf_addr_end Mod 65536) / 256)))
                 If Speed_Dropbox.Checked = False Then delay(80000)
-                SerialPort1.Write(Chr(Int(flash_transf_addr_end Mod 256)))
+                SerialPort1.Write(Chr(flash_transf_addr_end Mod 256))
                 If Speed_Dropbox.Checked = False Then delay(80000)
             Case 4
                 SerialPort1.Write(vbNullChar)

@@ -113,9 +113,7 @@ Partial Public Class Form1
 
         Next
 
-        Dim Data_in_Text1 As String
-        Data_in_Text1 = vbCrLf
-        My.Computer.FileSystem.WriteAllText(Directory.GetCurrentDirectory + "\Data_Transfer_report.txt", Data_in_Text1, True)
+        My.Computer.FileSystem.WriteAllText(Directory.GetCurrentDirectory + "\Data_Transfer_report.txt", vbCrLf, True)
 
         Return ret_value
 
@@ -206,7 +204,7 @@ Partial Public Class Form1
                 index_3 = InStrRev(lines_2(splits_2), ",")
                 ' The first byte is the number between the last "{" and the last ","; it must be
                 ' 0-255 or the Byte assignment throws.
-                data = Int(CULng(Mid(lines_2(splits_2), index_1_2 + 1, index_3 - index_1_2 - 1))) 'to byte
+                data = CULng(Mid(lines_2(splits_2), index_1_2 + 1, index_3 - index_1_2 - 1)) 'to byte
                 Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(data)
                 Serial_Daten_Buf_index = Serial_Daten_Buf_index + 1
 
@@ -243,7 +241,7 @@ Partial Public Class Form1
             End If
 
             'report
-            Data_in_Text = FONTLIST.Items.Item(number_fonts).ToString + vbTab + vbTab + "Fonts Index starts:" + vbTab + "0x" + Hex(flash_transf_addr_start) + " ~ " + "0x" + Hex(vbTab & flash_transf_addr_end) + vbCrLf
+            Data_in_Text = FONTLIST.Items.Item(number_fonts).ToString + vbTab + vbTab + "Fonts Index starts:" + vbTab + "0x" + Hex(flash_transf_addr_start) + " ~ " + "0x" + Hex(flash_transf_addr_end) + vbCrLf
             My.Computer.FileSystem.WriteAllText(Directory.GetCurrentDirectory + "\Data_Transfer_report.txt", Data_in_Text, True)
 
             If get_answer() = False Then ' user not want to send the next file.
