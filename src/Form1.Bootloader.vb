@@ -629,9 +629,9 @@ erasing_loop:
                 Dim reader As StreamReader = New StreamReader(ImportFile.FileName)
                 Dim line As String = ""
                 Dim imagename_last As String = ""
-                Dim lenth_sum As Integer
-                Dim lenth_sum1 As Integer
-                Dim lenth_sum2 As Integer
+                Dim tab_pos As Integer
+                Dim height_tag_pos As Integer
+                Dim fonts_tag_pos As Integer
                 Dim error_messag As String = " The File(s):" & vbCrLf & vbCrLf
                 Dim non_existing As Integer = 0
                 Dim file_path As String
@@ -657,17 +657,17 @@ erasing_loop:
                     ' Only lines holding a drive or network path are entries; the file name runs
                     ' up to the first tab.
                     If (InStr(1, line, ":\") > 0 Or InStr(1, line, "\\") > 0) Then
-                        lenth_sum = InStr(1, line, vbTab)
+                        tab_pos = InStr(1, line, vbTab)
                         ' A line with no tab is a name alone.
-                        If lenth_sum = 0 Then lenth_sum = Len(line) + 1
-                        lenth_sum1 = InStr(1, line, vbTab & "img.Height: ")
-                        lenth_sum2 = InStr(1, line, vbTab & "Fonts ")
+                        If tab_pos = 0 Then tab_pos = Len(line) + 1
+                        height_tag_pos = InStr(1, line, vbTab & "img.Height: ")
+                        fonts_tag_pos = InStr(1, line, vbTab & "Fonts ")
                         ' Only a repeat of the immediately preceding name is skipped; a name seen
                         ' earlier is counted again.
-                        If Not imagename_last = Microsoft.VisualBasic.Left(line, lenth_sum - 1) Then
-                            imagename_last = Microsoft.VisualBasic.Left(line, lenth_sum - 1)
+                        If Not imagename_last = Microsoft.VisualBasic.Left(line, tab_pos - 1) Then
+                            imagename_last = Microsoft.VisualBasic.Left(line, tab_pos - 1)
                             If File.Exists(imagename_last) Then
-                                If lenth_sum1 > 0 Then
+                                If height_tag_pos > 0 Then
                                     flash_size_occupied += get_image_size(imagename_last)
                                     ' An entry that update_flash_indicator rejects has its size
                                     ' taken back and is not listed.
@@ -677,7 +677,7 @@ erasing_loop:
                                         flash_size_occupied -= get_image_size(imagename_last)
                                     End If
                                 End If
-                                If lenth_sum2 > 0 Then
+                                If fonts_tag_pos > 0 Then
                                     flash_size_occupied += get_font_size(imagename_last)
                                     If update_flash_indicator() = True Then
                                         FONTLIST.Items.Add(imagename_last)

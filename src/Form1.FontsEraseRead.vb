@@ -16,7 +16,7 @@ Partial Public Class Form1
         ' list order.
         ReDim flash_fonts_info(0 To FONTLIST.Items.Count - 1, 0 To 3)
         Dim byte_to_write As Byte
-        Dim closing_bracket_pos As Integer
+        Dim opening_bracket_pos As Integer
         Dim next_comma_pos As Integer
         Dim report_line As String
         For l = 0 To FONTLIST.Items.Count - 1
@@ -66,9 +66,9 @@ Partial Public Class Form1
             For i = 0 To UBound(font_char_break) - 1
                 ' The first field is the text between the last "{" and the last ","; it must
                 ' convert with CULng and fit in a Byte.
-                closing_bracket_pos = InStrRev(font_char_break(i), "{")
+                opening_bracket_pos = InStrRev(font_char_break(i), "{")
                 next_comma_pos = InStrRev(font_char_break(i), ",")
-                byte_to_write = CULng(Mid(font_char_break(i), closing_bracket_pos + 1, next_comma_pos - closing_bracket_pos - 1)) 'first BYTE
+                byte_to_write = CULng(Mid(font_char_break(i), opening_bracket_pos + 1, next_comma_pos - opening_bracket_pos - 1)) 'first BYTE
                 SerialPort1.Write(Chr(byte_to_write))
                 ' Skips the comma and the one character after it.
                 char_breaked = Mid(font_char_break(i), next_comma_pos + 2)

@@ -34,16 +34,16 @@ Partial Public Class Form1
                     For col = 0 To image.Width - 1
 
                         ' Bytes go out blue, green, red for each pixel, rows top to bottom.
-                        Dim prg As Color = image.GetPixel(col, row)
+                        Dim pixel As Color = image.GetPixel(col, row)
 
                         'write to data to buffer
-                        Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(prg.B)
+                        Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(pixel.B)
                         Serial_Daten_Buf_index = Serial_Daten_Buf_index + 1
 
-                        Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(prg.G)
+                        Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(pixel.G)
                         Serial_Daten_Buf_index = Serial_Daten_Buf_index + 1
 
-                        Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(prg.R)
+                        Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(pixel.R)
                         Serial_Daten_Buf_index = Serial_Daten_Buf_index + 1
 
                         ' The buffer size is a Byte, so at most 255 chars go out per write.
@@ -78,16 +78,16 @@ Partial Public Class Form1
                 For row = 0 To image.Height - 1
                     For col = 0 To image.Width - 1
 
-                        Dim prg As Color = image.GetPixel(col, row)
+                        Dim pixel As Color = image.GetPixel(col, row)
 
                         ' RGB 5:6:5 goes out low byte first. Bits 0-4 hold blue and bits 5-7 the
                         ' low three bits of green; Mod 256 drops the green bits that belong to the
                         ' next byte. White gives 0xFF, 0xFF and pure red gives 0x00 then 0xF8.
-                        SerialPort1.Write(Chr(((prg.B >> 3) + ((prg.G >> 2) << 5)) Mod 256))
+                        SerialPort1.Write(Chr(((pixel.B >> 3) + ((pixel.G >> 2) << 5)) Mod 256))
 
                         ' The high byte holds the top three green bits in bits 0-2 and red's top
                         ' five bits in bits 3-7.
-                        SerialPort1.Write(Chr(((prg.G >> 5) + ((prg.R >> 3) << 3)) Mod 256))
+                        SerialPort1.Write(Chr(((pixel.G >> 5) + ((pixel.R >> 3) << 3)) Mod 256))
 
                     Next
                     ibytecounter = ibytecounter + 2 * image.Width
@@ -124,11 +124,11 @@ Partial Public Class Form1
 
         Dim number_fonts As Integer
         Dim splits_1, splits_2, splits_3 As Long
-        Dim lines_1() As String, lines_2() As String, lines_3() As String
+        Dim font_line_break() As String, font_char_break() As String, font_space_break() As String
         Serial_Daten_Buf_index = 0
 
         Dim data As Byte
-        Dim index_1_2, index_3 As Integer
+        Dim opening_bracket_pos, next_comma_pos As Integer
 
         ' ReDim without Preserve zeroes every row; if the user stops early, the columns not yet
         ' reached for that font stay 0.
@@ -139,13 +139,13 @@ Partial Public Class Form1
             Dim splitsText() As String = Split(My.Computer.FileSystem.ReadAllText(FONTLIST.Items.Item(number_fonts).ToString), "};")
             ' Element 0 is the text before the first "0x", so UBound equals the number of pixel
             ' bytes. Each byte is the two hex digits right after "0x", so "F9," gives 249.
-            lines_1 = Split(splitsText(0), "0x")     '#define UIF_CG_Pixel_Table {0x00(100F~0211) ~ 0xF9F9
-            lines_2 = Split(splitsText(1), "},")     '{ 0x,0x,0x,0x,0x,0x,0x,0x,0x,0x,0x,0x(1004~100F) ~ 0x,0x,0x,0x
-            lines_3 = Split(splitsText(2), vbTab)    '0x013C - Pixel table; Character height;	0x0015 - Index table; Width, in pixels, of space character
+            font_line_break = Split(splitsText(0), "0x")     '#define UIF_CG_Pixel_Table {0x00(100F~0211) ~ 0xF9F9
+            font_char_break = Split(splitsText(1), "},")     '{ 0x,0x,0x,0x,0x,0x,0x,0x,0x,0x,0x,0x(1004~100F) ~ 0x,0x,0x,0x
+            font_space_break = Split(splitsText(2), vbTab)    '0x013C - Pixel table; Character height;	0x0015 - Index table; Width, in pixels, of space character
 
             flash_transf_addr_start = ((Fix(flash_transf_addr_end / 16)) + 1) * 16
             ' The end is inclusive: 300 bytes starting at 0x130 end at 0x25B.
-            flash_transf_addr_end = flash_transf_addr_start + UBound(lines_1) - LBound(lines_1) - 1
+            flash_transf_addr_end = flash_transf_addr_start + UBound(font_line_break) - LBound(font_line_break) - 1
 
             flash_fonts_info(number_fonts, 0) = flash_transf_addr_start
 
@@ -153,9 +153,9 @@ Partial Public Class Form1
             send_startcode(2)
 
             'Write Pixel Table Data
-            For splits_1 = 1 To UBound(lines_1)
+            For splits_1 = 1 To UBound(font_line_break)
 
-                data = Int("&H" + Strings.Left(lines_1(splits_1), 2)) 'to byte;
+                data = Int("&H" + Strings.Left(font_line_break(splits_1), 2)) 'to byte;
 
                 'with buffer
                 Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(data)
@@ -167,8 +167,8 @@ Partial Public Class Form1
                 End If
 
                 ' The progress total counts pixel bytes plus index entries, so the index loop
-                ' continues from UBound(lines_1).
-                If splits_1 Mod 12 = 0 Then paint_form2(True, PICTURELIST.Items.Count + number_fonts + 1, PICTURELIST.Items.Count + FONTLIST.Items.Count, splits_1, UBound(lines_1) + UBound(lines_2))
+                ' continues from UBound(font_line_break).
+                If splits_1 Mod 12 = 0 Then paint_form2(True, PICTURELIST.Items.Count + number_fonts + 1, PICTURELIST.Items.Count + FONTLIST.Items.Count, splits_1, UBound(font_line_break) + UBound(font_char_break))
             Next
 
             If Serial_Daten_Buf_index <> 0 Then
@@ -191,36 +191,36 @@ Partial Public Class Form1
 
             ' 3 bytes per index entry. The piece after the final "}," is not an entry, so UBound
             ' entries make 3*UBound bytes.
-            flash_transf_addr_end = flash_transf_addr_start + 3 * (UBound(lines_2) - LBound(lines_2)) - 1 '3 Bytes for each Char
+            flash_transf_addr_end = flash_transf_addr_start + 3 * (UBound(font_char_break) - LBound(font_char_break)) - 1 '3 Bytes for each Char
 
             flash_fonts_info(number_fonts, 1) = flash_transf_addr_start
 
             'transfer start signal
             send_startcode(3)
 
-            For splits_2 = 0 To UBound(lines_2) - 1
+            For splits_2 = 0 To UBound(font_char_break) - 1
 
-                index_1_2 = InStrRev(lines_2(splits_2), "{")
-                index_3 = InStrRev(lines_2(splits_2), ",")
+                opening_bracket_pos = InStrRev(font_char_break(splits_2), "{")
+                next_comma_pos = InStrRev(font_char_break(splits_2), ",")
                 ' The first byte is the number between the last "{" and the last ","; it must be
                 ' 0-255 or the Byte assignment throws.
-                data = CULng(Mid(lines_2(splits_2), index_1_2 + 1, index_3 - index_1_2 - 1)) 'to byte
+                data = CULng(Mid(font_char_break(splits_2), opening_bracket_pos + 1, next_comma_pos - opening_bracket_pos - 1)) 'to byte
                 Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(data)
                 Serial_Daten_Buf_index = Serial_Daten_Buf_index + 1
 
 
                 'write to data to buffer
-                Dim i As String
+                Dim char_breaked As String
                 ' Skip the comma and one following character. The value goes out high byte first,
                 ' so 316 gives 1 then 60; 65536 or more makes the high byte exceed 255 and the
                 ' Byte assignment throws.
-                i = Mid(lines_2(splits_2), index_3 + 2)
-                data = Int(CULng(i) / 256)
+                char_breaked = Mid(font_char_break(splits_2), next_comma_pos + 2)
+                data = Int(CULng(char_breaked) / 256)
 
                 Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(data)
                 Serial_Daten_Buf_index = Serial_Daten_Buf_index + 1
 
-                data = CULng(i) Mod 256
+                data = CULng(char_breaked) Mod 256
                 Serial_Daten_Buf(Serial_Daten_Buf_index) = Chr(data)
                 Serial_Daten_Buf_index = Serial_Daten_Buf_index + 1
 
@@ -232,7 +232,7 @@ Partial Public Class Form1
                 End If
 
 
-                If splits_2 Mod 12 = 0 Then paint_form2(True, PICTURELIST.Items.Count + number_fonts + 1, PICTURELIST.Items.Count + FONTLIST.Items.Count, UBound(lines_1) + splits_2, UBound(lines_1) + UBound(lines_2))
+                If splits_2 Mod 12 = 0 Then paint_form2(True, PICTURELIST.Items.Count + number_fonts + 1, PICTURELIST.Items.Count + FONTLIST.Items.Count, UBound(font_line_break) + splits_2, UBound(font_line_break) + UBound(font_char_break))
             Next
 
             If Serial_Daten_Buf_index <> 0 Then
@@ -251,15 +251,15 @@ Partial Public Class Form1
 
             ' Height and space width are the number before the first comma in the tab-separated
             ' piece that names them.
-            For splits_3 = LBound(lines_3) To UBound(lines_3)
-                If InStr(lines_3(splits_3), "Character height") Then
-                    index_3 = InStr(lines_3(splits_3), ",")
-                    flash_fonts_info(number_fonts, 2) = CULng(Mid(lines_3(splits_3), 1, index_3 - 1))
+            For splits_3 = LBound(font_space_break) To UBound(font_space_break)
+                If InStr(font_space_break(splits_3), "Character height") Then
+                    next_comma_pos = InStr(font_space_break(splits_3), ",")
+                    flash_fonts_info(number_fonts, 2) = CULng(Mid(font_space_break(splits_3), 1, next_comma_pos - 1))
                 End If
 
-                If InStr(lines_3(splits_3), "Width, in pixels, of space character") Then
-                    index_3 = InStr(lines_3(splits_3), ",")
-                    flash_fonts_info(number_fonts, 3) = CULng(Mid(lines_3(splits_3), 1, index_3 - 1))
+                If InStr(font_space_break(splits_3), "Width, in pixels, of space character") Then
+                    next_comma_pos = InStr(font_space_break(splits_3), ",")
+                    flash_fonts_info(number_fonts, 3) = CULng(Mid(font_space_break(splits_3), 1, next_comma_pos - 1))
                 End If
             Next
 
